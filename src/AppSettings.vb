@@ -16,7 +16,7 @@ Public Class AppSettings
         Dim configXml As XmlDocument
 
         configXml = New XmlDocument()
-        configXml.Load(Application.ExecutablePath + ".Config")
+        configXml.Load(Application.ExecutablePath + ".config")
 
         appset = configXml.SelectSingleNode("configuration")
         If Not appset Is Nothing Then
@@ -32,7 +32,7 @@ Public Class AppSettings
                     End If
                 Next
 
-                configXml.Save(Application.ExecutablePath + ".Config")
+                configXml.Save(Application.ExecutablePath + ".config")
                 ChangeValue = True
             End If
 

@@ -188,7 +188,7 @@ Public Class DatabaseInstaller
     End Sub
 
     Private Sub DatabaseInstaller_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        lblInfo.Text = lblInfo.Text.Replace("<ProductName>", [ProductName])
+        lblInfo.Text = lblInfo.Text.Replace("<ProductName>", ProducName)
         txtSchema.Text = SchemaSQL
     End Sub
 

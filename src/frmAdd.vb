@@ -163,23 +163,23 @@ Public Class frmAdd
         If cboPrinterType.Text = "Network Printer" Then
             ' A UNC path needs the leading double backslash and at least five characters.
             If PrinterServer.Length < 5 Or PrinterServer.StartsWith("\\") = False Then
-                MessageBox.Show("Invalid Print Server.  Please enter a UNC Path for the printer" & vbCrLf & "e.g. \\Server\PrinterShare", "Error", 0, 16)
+                MessageBox.Show("Invalid Print Server.  Please enter a UNC Path for the printer" & vbCrLf & "e.g. \\Server\PrinterShare", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
 
             ' The last backslash must sit at index 4 or later and not end the text, e.g. "\\ab\p"
             ' passes (index 4) but "\\a\p" (index 3) and "\\ab\" fail.
             If PrinterServer.LastIndexOf("\") < 4 Or PrinterServer.EndsWith("\") = True Then
-                MessageBox.Show("Invalid Print Server.  Please enter a UNC Path for the printer" & vbCrLf & "e.g. \\Server\PrinterShare", "Error", 0, 16)
+                MessageBox.Show("Invalid Print Server.  Please enter a UNC Path for the printer" & vbCrLf & "e.g. \\Server\PrinterShare", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
         Else
             If PrinterName = "" Then
-                MessageBox.Show("Please enter a printer name", "Error", 0, 16)
+                MessageBox.Show("Please enter a printer name", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
             If PrinterName.StartsWith("\\") Then
-                MessageBox.Show("Please specify the Printer Name (Not a UNC Path)", "Error", 0, 16)
+                MessageBox.Show("Please specify the Printer Name (Not a UNC Path)", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
 
@@ -198,14 +198,13 @@ Public Class frmAdd
         ' followed by a colon, e.g. "E:" passes, while "C:", "E" and "EF:" fail.
         Dim r As New System.Text.RegularExpressions.Regex("\A[D-Z]:$")
         If r.IsMatch(DriveLetter) = False Then
-            MessageBox.Show("Invalid Drive", "Error", 0, 16)
+            MessageBox.Show("Invalid Drive", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
 
         'Check, Does Path Exist?
         If System.IO.Directory.Exists(txtUNC.Text) = False Then
-            ' Buttons 4 = YesNo, icon 48 = Exclamation; 7 is DialogResult.No.
-            If MessageBox.Show("UNC Path does not appear to exist. Continue?", "WARNING", 4, 48) = 7 Then Exit Sub
+            If MessageBox.Show("UNC Path does not appear to exist. Continue?", "WARNING", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = DialogResult.No Then Exit Sub
         End If
 
         Install("Drive")
@@ -229,7 +228,7 @@ Public Class frmAdd
             flag = cboFlag.SelectedIndex
             NameText = txtComputerName.Text
             If NameText = "" Then
-                MessageBox.Show("Invalid Computer Name", "Error", 0, 16)
+                MessageBox.Show("Invalid Computer Name", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Function
             End If
         End If
@@ -237,7 +236,7 @@ Public Class frmAdd
             CritType = 2
             NameText = cboGroup.Text
             If NameText = "" Then
-                MessageBox.Show("Invalid Group Name", "Error", 0, 16)
+                MessageBox.Show("Invalid Group Name", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Function
             End If
         End If
@@ -245,7 +244,7 @@ Public Class frmAdd
             CritType = 3
             NameText = txtUser.Text
             If NameText = "" Then
-                MessageBox.Show("Invalid User Name", "Error", 0, 16)
+                MessageBox.Show("Invalid User Name", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Function
             End If
         End If
@@ -262,7 +261,7 @@ Public Class frmAdd
         'If not, add new
         If CID = 0 Then
             CID = Crit.AddCriteria(NameText, CritType, flag, ScriptID)
-            If CID = 0 Then MessageBox.Show("Unable to add new Criteria", "Error", 0, 16)
+            If CID = 0 Then MessageBox.Show("Unable to add new Criteria", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
         'CID Complete
@@ -292,11 +291,11 @@ Public Class frmAdd
 
     Private Sub bttnAddCustom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnAddCustom.Click
         If cboCustom.Text = "" Then
-            MessageBox.Show("Please select a custom function", "Error", 0, 16)
+            MessageBox.Show("Please select a custom function", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
             'Check Selection
             If cboCustom.SelectedValue Is Nothing OrElse cboCustom.SelectedValue.ToString.Length <> 36 Then
-                MessageBox.Show("Please select a a valid option", "Error", 0, 16)
+                MessageBox.Show("Please select a a valid option", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
 

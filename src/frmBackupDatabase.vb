@@ -108,6 +108,28 @@ Public Class frmBackupDatabase
         End Try
     End Sub
 
+    ''' <summary>
+    ''' RESTORE replaces the database with the backup file's contents, so the file must exist.
+    ''' </summary>
+    Private Sub RestoreDatabase(ByVal Database As String, ByVal Path As String)
+        If System.IO.File.Exists(Path) = False Then
+            MessageBox.Show("The backup file does not exist.  Please choose a different backup file", "RESTORE INCOMPLETE", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
+        End If
+
+        ' The ? markers bind by position, so the database goes before the file.
+        Dim cmd As New OleDbCommand("RESTORE DATABASE ? FROM DISK = ?", cn)
+        cmd.Parameters.Add("P1", Database)
+        cmd.Parameters.Add("P2", Path)
+
+        Try
+            cmd.ExecuteNonQuery()
+            MessageBox.Show("Database Restore Completed", "Database Restore", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Catch e As Exception
+            MessageBox.Show(e.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
     Private Sub BackupDatabase_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' With no connection string given, the Data Links dialog asks for one, starting from the
         ' local server with Windows authentication.

@@ -1,5 +1,4 @@
 Imports TD = System.Threading.Thread
-Imports TS = System.Threading.ThreadStart
 Imports System.Management
 Imports System.Runtime.InteropServices
 
