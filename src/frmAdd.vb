@@ -6,7 +6,7 @@ Public Class frmAdd
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
-
+        AddGlyphs(ImageList1, "P", "D", "F")
     End Sub
 
 #Region "Declarations"

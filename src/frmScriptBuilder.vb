@@ -48,6 +48,7 @@ Public Class frmScriptBuilder
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call
+        AddGlyphs(imgButtons, "|<", ">|", "<", ">", "X", "E", "+", "S", "C")
     End Sub
 
     ''' <summary>
@@ -103,6 +104,7 @@ Public Class frmScriptBuilder
             ElseIf f.ReturnValue = UserInput.Install Then
                 Dim installdb As New InstallDatabase
                 installdb.InstallDB()
+                connect()
             ElseIf f.ReturnValue = UserInput.Retry Then
                 connect()
             End If
@@ -858,8 +860,9 @@ Public Class frmScriptBuilder
         nodContains.Nodes.Clear()
         nodGroups.Nodes.Clear()
         nodUsers.Nodes.Clear()
-        ' With no scripts, the tree keeps only its fixed nodes.
-        If dtScripts.Rows.Count = 0 Then
+        ' With no scripts, the tree keeps only its fixed nodes. Mono reports position -1 while a
+        ' refill is adding rows, and there is no current script then either.
+        If dtScripts.Rows.Count = 0 Or cmScript.Position < 0 Then
             Return
         End If
 
@@ -1073,7 +1076,10 @@ Public Class frmScriptBuilder
 
     Private Function SavedtScripts() As Integer
         ' Pushes pending edits from the bound controls into the current row so that Update sees
-        ' them.
+        ' them. Each binding writes its value first, because Mono's EndCurrentEdit does not.
+        For Each b As Binding In cmScript.Bindings
+            b.WriteValue()
+        Next
         Me.cmScript.EndCurrentEdit()
 
         ' OleDb binds "?" placeholders by position, not by name, so the parameter order must match
