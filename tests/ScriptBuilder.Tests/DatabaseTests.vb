@@ -1,0 +1,65 @@
+Public Class DatabaseTests
+    <Fact>
+    Public Sub InstalledDatabasePassesTheVersionCheck()
+        InstallDatabase()
+        Assert.Equal("ScriptBuilder1", Scalar("SELECT VersionID FROM Version"))
+        Dim f As New frmScriptBuilder
+        f.cn.ConnectionString = AppSettings.ConnectionString
+        Invoke(f, "connect")
+        Assert.Equal(ConnectionState.Open, f.cn.State)
+    End Sub
+
+    <Fact>
+    Public Sub ScriptSavedThroughTheFormComesBack()
+        InstallDatabase()
+        Dim f As New frmScriptBuilder
+        Click(f, "frmScriptBuilder_Load")
+        Invoke(f, "bttnAdd_Click")
+        f.txtName.Text = "Logon"
+        f.txtPrinterPath.Text = "printers.vbs"
+        Assert.True(CBool(Invoke(f, "UpdateDB")))
+
+        Dim again As New frmScriptBuilder
+        Click(again, "frmScriptBuilder_Load")
+        Dim row As DataRow = CType(Field(again, "dtScripts"), DataTable).Rows(0)
+        Assert.Equal("Logon", row("ScriptName"))
+        Assert.Equal("printers.vbs", row("PrinterPath"))
+        Assert.True(CBool(row("AutoSave")))
+        Assert.Equal("1 / 1", again.lblPos.Text)
+    End Sub
+
+    <Fact>
+    Public Sub BuildScriptWritesTheFourFiles()
+        InstallDatabase()
+        Dim data As New SBData
+        data.AddPrinter("\\srv\hp", True, data.AddCriteria("LAB", 1, 0, AddScript("Logon")), False)
+        Dim f As New frmScriptBuilder
+        Click(f, "frmScriptBuilder_Load")
+        Dim dir As String = Directory.CreateDirectory(Path.Combine("Build", Guid.NewGuid().ToString())).FullName
+        f.txtPrinterPath.Text = Path.Combine(dir, "printers.vbs")
+        f.txtDrivePath.Text = Path.Combine(dir, "drives.vbs")
+        f.txtCustomPath.Text = Path.Combine(dir, "custom.vbs")
+        f.txtCombinedPath.Text = Path.Combine(dir, "combined.vbs")
+        Click(f, "bttnBuildScript_Click")
+        Assert.Contains("AddPrinter ""\\srv\hp"", True", File.ReadAllText(f.txtPrinterPath.Text))
+        Assert.Contains("AddPrinter ""\\srv\hp"", True", File.ReadAllText(f.txtCombinedPath.Text))
+        Assert.DoesNotContain("AddPrinter ""\\srv\hp""", File.ReadAllText(f.txtDrivePath.Text))
+        Assert.DoesNotContain("AddPrinter ""\\srv\hp""", File.ReadAllText(f.txtCustomPath.Text))
+    End Sub
+
+    <Fact>
+    Public Sub RestoreGivesBackWhatWasBackedUp()
+        InstallDatabase()
+        AddScript("Kept")
+        Dim backup As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".DAT")
+        Command("BACKUP DATABASE ? TO DISK = ?", "ScriptBuilder", backup).ExecuteNonQuery()
+        Command("DELETE Scripts").ExecuteNonQuery()
+        Assert.Equal(0L, Scalar("SELECT Count(*) FROM Scripts"))
+
+        Dim restoreConnection As String = AppSettings.ConnectionString
+        AppSettings.ConnectionString = Server
+        Command("RESTORE DATABASE ? FROM DISK = ?", "ScriptBuilder", backup).ExecuteNonQuery()
+        AppSettings.ConnectionString = restoreConnection
+        Assert.Equal("Kept", Scalar("SELECT ScriptName FROM Scripts"))
+    End Sub
+End Class
