@@ -231,7 +231,6 @@ Namespace Global.Crownwood.DotNetMagic.Controls
         Public Sub New()
             MyBase.New()
             GripStyle = ToolStripGripStyle.Hidden
-            Dock = DockStyle.None
         End Sub
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
