@@ -4,8 +4,8 @@
 Public Class frmAbout
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents lblProduct As New Label
-    Friend WithEvents bttnOK As New Button
+    Private lblProduct As New Label
+    Private bttnOK As New Button
 
     Public Sub New()
         MyBase.New()

@@ -143,8 +143,6 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbParameter
         Public ParameterName As String
         Public Value As Object
-        Public OleDbType As OleDbType
-        Public Size As Integer
         Public SourceColumn As String
 
         Public Sub New()
@@ -175,9 +173,8 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Public Function Add(ByVal Name As String, ByVal Type As OleDbType, ByVal Size As Integer, ByVal SourceColumn As String) As OleDbParameter
+            ' SQLite takes each value as it comes, so the type and size are not needed.
             Dim p As New OleDbParameter(Name, Nothing)
-            p.OleDbType = Type
-            p.Size = Size
             p.SourceColumn = SourceColumn
             Return Add(p)
         End Function
