@@ -5,34 +5,28 @@
 Namespace Global.Crownwood.DotNetMagic.Common
     Public Enum LayoutDirection
         Horizontal
-        Vertical
     End Enum
 
     Public Enum VisualStyle
         IDE
-        Plain
     End Enum
 End Namespace
 
 Namespace Global.Crownwood.DotNetMagic.Controls
     Public Enum TreeBorderStyle
-        None
         Themed
     End Enum
 
     Public Enum DrawStyle
-        Plain
         Full3D
     End Enum
 
     Public Enum LineBoxVisibility
-        Nowhere
         Always
         GroupOnly
     End Enum
 
     Public Enum GradientDirection
-        LeftToRight
         RightToLeft
     End Enum
 
@@ -42,8 +36,6 @@ Namespace Global.Crownwood.DotNetMagic.Controls
 
     Public Enum ScrollVisibility
         Auto
-        Always
-        Never
     End Enum
 
     Public Enum ViewControllers
@@ -53,12 +45,10 @@ Namespace Global.Crownwood.DotNetMagic.Controls
 
     Public Enum NodeCheckStates
         Without
-        TwoStates
     End Enum
 
     Public Enum TreeControlStyles
         Lines
-        Plain
     End Enum
 
     Public Class NodeEventArgs
@@ -107,10 +97,7 @@ Namespace Global.Crownwood.DotNetMagic.Controls
             End Get
         End Property
 
-        Public Property Expanded() As Boolean
-            Get
-                Return IsExpanded
-            End Get
+        Public WriteOnly Property Expanded() As Boolean
             Set(ByVal Value As Boolean)
                 If Value Then Expand() Else Collapse()
             End Set
@@ -327,7 +314,6 @@ End Namespace
 
 Namespace Global.Crownwood.DotNetMagic.Menus
     Public Enum Animation
-        None
         RollVerPositive
     End Enum
 
@@ -339,7 +325,6 @@ Namespace Global.Crownwood.DotNetMagic.Menus
         Public ReadOnly MenuCommands As MenuCommandCollection
         Private mImageList As ImageList
         Private mImageIndex As Integer = -1
-        Private mVisible As Boolean = True
         Public Event Click As EventHandler
 
         Public Sub New(ByVal Text As String)
@@ -364,12 +349,8 @@ Namespace Global.Crownwood.DotNetMagic.Menus
             End Set
         End Property
 
-        Public Property Visible() As Boolean
-            Get
-                Return mVisible
-            End Get
+        Public WriteOnly Property Visible() As Boolean
             Set(ByVal Value As Boolean)
-                mVisible = Value
                 Item.Available = Value
             End Set
         End Property
