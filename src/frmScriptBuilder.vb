@@ -861,8 +861,9 @@ Public Class frmScriptBuilder
         nodGroups.Nodes.Clear()
         nodUsers.Nodes.Clear()
         ' With no scripts, the tree keeps only its fixed nodes. Mono reports position -1 while a
-        ' refill is adding rows, and there is no current script then either.
-        If dtScripts.Rows.Count = 0 Or cmScript.Position < 0 Then
+        ' refill is adding rows, and a position past the rows while AddNew adds an unsaved one;
+        ' there is no current script then either.
+        If dtScripts.Rows.Count = 0 Or cmScript.Position < 0 Or cmScript.Position >= dtScripts.Rows.Count Then
             Return
         End If
 
@@ -1076,10 +1077,14 @@ Public Class frmScriptBuilder
 
     Private Function SavedtScripts() As Integer
         ' Pushes pending edits from the bound controls into the current row so that Update sees
-        ' them. Each binding writes its value first, because Mono's EndCurrentEdit does not.
-        For Each b As Binding In cmScript.Bindings
-            b.WriteValue()
-        Next
+        ' them. Each binding writes its value first, because Mono's EndCurrentEdit does not. The
+        ' controls hold the user's values only while a script is being edited; after a Delete
+        ' they would overwrite the row that became current.
+        If EditMode Then
+            For Each b As Binding In cmScript.Bindings
+                b.WriteValue()
+            Next
+        End If
         Me.cmScript.EndCurrentEdit()
 
         ' OleDb binds "?" placeholders by position, not by name, so the parameter order must match
