@@ -111,7 +111,7 @@ Public Class frmAdd
                 Dim dt As DataTable = printers.GetPrinterList(ScriptID)
                 cboPrintServer.DataSource = dt
                 cboPrintServer.DisplayMember = "PrintServer"
-                cboPrintServer.Text = ""
+                cboPrintServer.SelectedIndex = -1
 
             Case 1  'Add Drive
                 pnlMapped.Visible = True
@@ -131,7 +131,7 @@ Public Class frmAdd
                 cboCustom.ValueMember = "CodeID"
                 cboCustom.DataSource = dt
                 bttnAddCustom.Visible = True
-                cboCustom.Text = ""
+                cboCustom.SelectedIndex = -1
         End Select
 
 
