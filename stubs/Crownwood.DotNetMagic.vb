@@ -418,10 +418,10 @@ Namespace Global.Crownwood.DotNetMagic.Menus
 
         ''' <summary>
         ''' Shows the commands at the screen point and returns at once; a chosen command raises
-        ''' its Click.
+        ''' its Click. A popup with no commands shows nothing.
         ''' </summary>
         Public Sub TrackPopup(ByVal ScreenPos As Point)
-            Strip.Show(ScreenPos)
+            If Strip.Items.Count > 0 Then Strip.Show(ScreenPos)
         End Sub
     End Class
 End Namespace

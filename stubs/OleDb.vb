@@ -4,7 +4,8 @@
 ' Source names that folder, "(local)" a folder under this user's application data, and Initial
 ' Catalog the database (master when absent). The T-SQL that SQLite lacks is answered here from the
 ' server's own files: sp_helpdb, CREATE DATABASE, BACKUP and RESTORE DATABASE, DELETE without FROM,
-' CHARINDEX, NEWID() and IDENTITY(1,1).
+' CHARINDEX, NEWID() and IDENTITY(1,1). Provider=ADsDSOObject is the directory of Directory.vb: its
+' group query is answered from the directory's file.
 Imports System.Data.Common
 Imports System.IO
 Imports System.Text.RegularExpressions
@@ -30,6 +31,7 @@ Namespace Global.System.Data.OleDb
         Private mConnectionString As String
         Private mDatabase As String
         Private mServer As String
+        Private mProvider As String
         Friend Sqlite As SqliteConnection
 
         Shared Sub New()
@@ -52,6 +54,7 @@ Namespace Global.System.Data.OleDb
                 Dim b As New DbConnectionStringBuilder
                 b.ConnectionString = Value
                 mConnectionString = Value
+                mProvider = If(b.ContainsKey("Provider"), CStr(b("Provider")), "")
                 mServer = If(b.ContainsKey("Data Source"), CStr(b("Data Source")), "(local)")
                 If mServer = "(local)" Then
                     mServer = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "ScriptBuilder", "SQL Server")
@@ -74,6 +77,8 @@ Namespace Global.System.Data.OleDb
 
         Public Sub Open()
             If Not Sqlite Is Nothing Then Throw New InvalidOperationException("The connection is already open.")
+            ' The directory has no database: each query reads its file.
+            If IsDirectory() Then Return
             Sqlite = OpenDatabase(mDatabase)
         End Sub
 
@@ -108,11 +113,31 @@ Namespace Global.System.Data.OleDb
             Return cn
         End Function
 
+        Friend Function IsDirectory() As Boolean
+            Return mProvider.Equals("ADsDSOObject", StringComparison.OrdinalIgnoreCase)
+        End Function
+
         Friend Function ListDatabases() As DataTable
+            Dim names As New Generic.List(Of String)
+            For Each f As String In Directory.GetFiles(mServer, "*.db")
+                names.Add(Path.GetFileNameWithoutExtension(f))
+            Next
+            Return NameTable(names)
+        End Function
+
+        ''' <summary>
+        ''' The directory's groups: a name a line in the file that the naming context names,
+        ''' relative to the program's folder.
+        ''' </summary>
+        Friend Function ListGroups(ByVal NamingContext As String) As DataTable
+            Return NameTable(File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, NamingContext)))
+        End Function
+
+        Private Function NameTable(ByVal Names As Generic.IEnumerable(Of String)) As DataTable
             Dim dt As New DataTable
             dt.Columns.Add("Name")
-            For Each f As String In Directory.GetFiles(mServer, "*.db")
-                dt.Rows.Add(Path.GetFileNameWithoutExtension(f))
+            For Each name As String In Names
+                If name.Trim() <> "" Then dt.Rows.Add(name.Trim())
             Next
             dt.DefaultView.Sort = "Name"
             Return dt.DefaultView.ToTable()
@@ -215,12 +240,19 @@ Namespace Global.System.Data.OleDb
         End Function
 
         ''' <summary>
-        ''' Answers the statements that act on the server rather than inside one database. Returns
-        ''' False for any other statement; sp_helpdb hands back its rows in dt.
+        ''' Answers the statements that act on the server rather than inside one database, and the
+        ''' directory's group query. Returns False for any other statement; sp_helpdb and the group
+        ''' query hand back their rows in dt.
         ''' </summary>
-        Private Function RunServerCommand(ByRef dt As DataTable) As Boolean
+        Friend Function RunServerCommand(ByRef dt As DataTable) As Boolean
             Dim m As Match
             Try
+                If Connection.IsDirectory() Then
+                    m = Regex.Match(CommandText, "^\s*SELECT\s+Name\s+FROM\s+'LDAP://([^']*)'\s+WHERE\s+objectClass\s*=\s*'group'\s+ORDER\s+BY\s+Name\s*$", RegexOptions.IgnoreCase)
+                    If Not m.Success Then Throw New OleDbException("The directory answers only the group query.", Nothing)
+                    dt = Connection.ListGroups(m.Groups(1).Value)
+                    Return True
+                End If
                 If Regex.IsMatch(CommandText, "^\s*exec\s+sp_helpdb\s*$", RegexOptions.IgnoreCase) Then
                     dt = Connection.ListDatabases()
                     Return True
@@ -247,11 +279,12 @@ Namespace Global.System.Data.OleDb
 
         ''' <summary>
         ''' Runs the statement on SQLite, with T-SQL's optional FROM after DELETE and the IDENTITY
-        ''' of the schema left to SQLite's own numbering.
+        ''' of the schema left to SQLite's AUTOINCREMENT, which, like IDENTITY, never reuses a
+        ''' number.
         ''' </summary>
         Friend Function Run(Of T)(ByVal Work As Func(Of SqliteCommand, T)) As T
             Dim sql As String = Regex.Replace(CommandText, "^(\s*DELETE)\s+(?!FROM\b)", "$1 FROM ", RegexOptions.IgnoreCase)
-            sql = Regex.Replace(sql, "\bIDENTITY\s*\(\s*1\s*,\s*1\s*\)", "", RegexOptions.IgnoreCase)
+            sql = Regex.Replace(sql, "\bIDENTITY\s*\(\s*1\s*,\s*1\s*\)([^,]*\bPRIMARY\s+KEY)", "$1 AUTOINCREMENT", RegexOptions.IgnoreCase)
             Dim c As New SqliteCommand(sql, Connection.Sqlite)
             For Each p As OleDbParameter In Parameters.List
                 Dim sp As New SqliteParameter
@@ -311,6 +344,11 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Public Function Fill(ByVal dt As DataTable) As Integer
+            Dim rows As DataTable = Nothing
+            If SelectCommand.RunServerCommand(rows) Then
+                dt.Load(rows.CreateDataReader())
+                Return rows.Rows.Count
+            End If
             Return SelectCommand.Run(Function(c) New SqliteDataAdapter(c).Fill(dt))
         End Function
 
