@@ -29,6 +29,46 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub ASecondScriptIsAddedAndWalkedThrough()
+        InstallDatabase()
+        AddScript("First")
+        Dim f As New frmScriptBuilder
+        Click(f, "frmScriptBuilder_Load")
+        Invoke(f, "bttnAdd_Click")
+        f.txtName.Text = "Second"
+        Assert.True(CBool(Invoke(f, "UpdateDB")))
+        Assert.Equal(2L, Scalar("SELECT Count(*) FROM Scripts"))
+        Assert.Equal("2 / 2", f.lblPos.Text)
+        Click(f, "bttnFirst_Click")
+        Assert.Equal("First", f.txtName.Text)
+    End Sub
+
+    <Fact>
+    Public Sub DeletingAScriptWritesOnlyThatRow()
+        InstallDatabase()
+        AddScript("First")
+        AddScript("Second")
+        Dim f As New frmScriptBuilder
+        Click(f, "frmScriptBuilder_Load")
+        CType(Field(f, "dtScripts"), DataTable).Rows(0).Delete()
+        Assert.Equal(1, Invoke(f, "SavedtScripts"))
+        Assert.Equal("Second", Scalar("SELECT ScriptName FROM Scripts"))
+    End Sub
+
+    <Fact>
+    Public Sub ANewScriptGetsNoneOfADeletedScriptsFunctions()
+        InstallDatabase()
+        AddScript("First")
+        Dim deleted As Integer = AddScript("Deleted")
+        Command("INSERT INTO CustomFunctions (CodeID, Description, ScriptID) VALUES (?, ?, ?)", Guid.NewGuid(), "Old", deleted).ExecuteNonQuery()
+        Command("DELETE Scripts WHERE ScriptID = ?", deleted).ExecuteNonQuery()
+        Dim editor As New frmEditCode
+        editor.ScriptID = AddScript("New")
+        Click(editor, "frmEditCode_Load")
+        Assert.Equal(0, editor.nodLocalCustomFunctions.Nodes.Count)
+    End Sub
+
+    <Fact>
     Public Sub BuildScriptWritesTheFourFiles()
         InstallDatabase()
         Dim data As New SBData

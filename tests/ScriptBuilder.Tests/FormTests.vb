@@ -74,6 +74,17 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub GroupsComeFromTheDirectory()
+        File.WriteAllLines("Directory", New String() {"Staff", "", "Domain Admins"})
+        Dim f As New frmScriptBuilder
+        Invoke(f, "GetGroups")
+        Dim groups As DataTable = CType(Field(f, "dtGroups"), DataTable)
+        Assert.Equal(2, groups.Rows.Count)
+        Assert.Equal("Domain Admins", groups.Rows(0)("Name"))
+        Assert.Equal("Staff", groups.Rows(1)("Name"))
+    End Sub
+
+    <Fact>
     Public Sub PreviewShowsTheScriptInNotepad()
         InstallDatabase()
         Dim scriptID As Integer = AddScript("Logon")
