@@ -114,7 +114,7 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Friend Function IsDirectory() As Boolean
-            Return mProvider.Equals("ADsDSOObject", StringComparison.OrdinalIgnoreCase)
+            Return String.Equals(mProvider, "ADsDSOObject", StringComparison.OrdinalIgnoreCase)
         End Function
 
         Friend Function ListDatabases() As DataTable
