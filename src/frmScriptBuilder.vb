@@ -1212,6 +1212,7 @@ Public Class frmScriptBuilder
             dtScripts.Rows(cmScript.Position).Delete()
             ' Exactly one row deleted means success.
             If SavedtScripts() = 1 Then
+                UpdatePos(Me, EventArgs.Empty)
                 MessageBox.Show("Script Deleted")
             Else
                 MessageBox.Show("Script was not deleted or may have already been deleted.", "Errror", MessageBoxButtons.OK, MessageBoxIcon.Warning)
