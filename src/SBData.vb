@@ -357,11 +357,12 @@ Friend Class SBData
         Dim sql As String
         Dim cmd As OleDbCommand
         Dim result As Guid
-        sql = "SELECT PrimaryKey FROM Printers WHERE PrintServer = ? AND CID = ? AND ScriptID =?"
+        sql = "SELECT PrimaryKey FROM Printers WHERE PrintServer = ? AND CID = ?"
         cmd = New OleDbCommand(sql, cn)
         cmd.Parameters.Add("@P1", PrintServer)
         cmd.Parameters.Add("@P2", CID)
         result = CType(cmd.ExecuteScalar(), Guid)
+        Return result
     End Function
 
     ''' <summary>

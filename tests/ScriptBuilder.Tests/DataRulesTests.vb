@@ -87,5 +87,6 @@ Public Class DataRulesTests
         Assert.Equal(False, Scalar("SELECT DefaultPrinter FROM Printers WHERE PrintServer = ?", "\\srv\color"))
         data.SetDefault(cid, "\\srv\hp", False)
         Assert.Equal(False, Scalar("SELECT DefaultPrinter FROM Printers WHERE PrintServer = ?", "\\srv\hp"))
+        Assert.Equal(Scalar("SELECT PrimaryKey FROM Printers WHERE PrintServer = ?", "\\srv\color"), data.GetPrinterGUID("\\srv\color", cid))
     End Sub
 End Class
