@@ -47,8 +47,8 @@ Friend Class vbScript
         Dim s As New AppSettings
         Data = AppSettings.ConnectionString
         cn = New OleDbConnection(Data)
-        ' The connection stays open after the constructor because the GetGlobal helpers run their
-        ' queries on cn.
+        ' The connection stays open while the constructor runs, because the GetGlobal helpers run
+        ' their queries on cn; it is closed once the text is built.
         cn.Open()
 
         cmd = New OleDbCommand("SELECT * FROM Scripts WHERE ScriptID = ?", cn)
@@ -298,6 +298,7 @@ Friend Class vbScript
 
 
         ScriptText = ScriptHeader.ToString()
+        cn.Close()
 
     End Sub
 

@@ -97,6 +97,7 @@ Public Class FormTests
         Environment.SetEnvironmentVariable("PATH", bin & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
 
         Dim script As New vbScript(scriptID, enumScriptType.PrinterScript)
+        Assert.Equal(ConnectionState.Closed, CType(Field(script, "cn").State, ConnectionState))
         script.PreviewScript()
         For i As Integer = 1 To 50
             If File.Exists(shown) Then Exit For
