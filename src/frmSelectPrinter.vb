@@ -36,6 +36,7 @@ Partial Public Class frmSelectPrinter
             cboPrintServers.Items.Add(dtr(0))
         Loop
         dtr.Close()
+        Cnn.Close()
     End Sub
 
     Private Sub cboPrintServers_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboPrintServers.TextChanged
@@ -44,6 +45,12 @@ Partial Public Class frmSelectPrinter
     End Sub
 
     Public Sub ListPrintShares()
+        ' The listing changes the form's controls, so a worker thread hands it to the form's own
+        ' thread.
+        If InvokeRequired Then
+            Invoke(New MethodInvoker(AddressOf ListPrintShares))
+            Exit Sub
+        End If
         Dim a As New ArrayList
         ' Recorded first so Timer1 does not start another listing for the same name.
         currentComputerName = cboPrintServers.Text
@@ -70,6 +77,9 @@ Partial Public Class frmSelectPrinter
                 End If
             Next
         Catch ex As ManagementException
+            sb1.Text = ex.Message
+            Exit Sub
+        Catch ex As UnauthorizedAccessException
             sb1.Text = ex.Message
             Exit Sub
         Catch ex As COMException
@@ -121,6 +131,8 @@ Partial Public Class frmSelectPrinter
             Dim diff As TimeSpan
             diff = Now().Subtract(Me.NameChangedTime)
             If diff.TotalMilliseconds > 1000 Then
+                ' Recorded before the thread starts, so the next tick does not start another.
+                currentComputerName = cboPrintServers.Text
                 Dim t As New TD(AddressOf Me.ListPrintShares)
                 t.Start()
             End If

@@ -66,6 +66,29 @@ Public Class FormTests
         Click(f, "bttnAdd_Click")
         Assert.Equal("\\PRINTSRV1\HP4050", f.PrintServer)
 
+        ' As the timer starts it: on a worker thread, while the dialog is open.
+        InstallDatabase()
+        Dim shown As New frmSelectPrinter
+        shown.Show()
+        shown.cboPrintServers.Text = "PRINTSRV1"
+        Dim failure As Exception = Nothing
+        Dim worker As New Threading.Thread(Sub()
+                                               Try
+                                                   shown.ListPrintShares()
+                                               Catch ex As Exception
+                                                   failure = ex
+                                               End Try
+                                           End Sub)
+        Control.CheckForIllegalCrossThreadCalls = True
+        worker.Start()
+        Do While worker.IsAlive
+            Application.DoEvents()
+        Loop
+        Control.CheckForIllegalCrossThreadCalls = False
+        Assert.Null(failure)
+        Assert.Equal(2, shown.tcPrinters.Nodes.Count)
+        shown.Dispose()
+
         Dim unknown As New frmSelectPrinter
         unknown.cboPrintServers.Text = "NOSUCHSERVER"
         unknown.ListPrintShares()
