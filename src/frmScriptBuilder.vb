@@ -1124,13 +1124,14 @@ Public Class frmScriptBuilder
 
         Try
             ' Returns the number of rows written. On an error the message is shown and the
-            ' function returns 0.
+            ' function returns -1.
             Return da.Update(dtScripts)
         Catch ex As OleDbException
             MessageBox.Show("Unable to update database:" + ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
             MessageBox.Show("Unexpected Error:" + ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+        Return -1
     End Function
     Private Sub FilldtScripts()
         Dim cmdScripts As New OleDbCommand("SELECT ScriptID, ScriptName, Description, AutoSave, OnErrorResumeNext, OptionExplicit, PrinterPath, DrivePath, CustomPath,CombinedPath FROM Scripts", cn)
@@ -1159,8 +1160,8 @@ Public Class frmScriptBuilder
         UpdateDB()
     End Sub
     Private Function UpdateDB() As Boolean
-        ' An empty name blocks saving. frmScriptBuilder_Closing uses this return value to cancel
-        ' the close.
+        ' An empty name or a failed update blocks saving, and the edits stay in edit mode.
+        ' frmScriptBuilder_Closing uses this return value to cancel the close.
         If txtName.Text = "" Then
             MessageBox.Show("Please Enter a script Name", "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
@@ -1168,7 +1169,7 @@ Public Class frmScriptBuilder
         ' FilldtScripts reloads every row and can move Position, so the old position is restored
         ' afterwards.
         Dim pos As Integer = cmScript.Position
-        SavedtScripts()
+        If SavedtScripts() < 0 Then Return False
         FilldtScripts()
         FillTree()
         cmScript.Position = pos
