@@ -454,6 +454,7 @@ Public Class frmScriptBuilder
                 pm.MenuCommands.AddRange(New Crownwood.DotNetMagic.Menus.MenuCommand() {Printer, Drive, UDF})
                 Pos = New Point(e.X, e.Y)
                 pm.TrackPopup(tc1.PointToScreen(New Point(e.X, e.Y)))
+                Return
             End If
             Dim PrinterNode As String
             Dim CID As Integer
