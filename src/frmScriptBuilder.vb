@@ -143,11 +143,12 @@ Public Class frmScriptBuilder
         f.DatabaseName = cn.Database
         f.Mode = BackupMode.Restore
         ' SQL Server can't restore a database that has open connections, so the shared connection
-        ' moves to master for the dialog and back afterwards. The tree is refilled because the
-        ' restored data may differ.
+        ' moves to master for the dialog and back afterwards. The scripts and the tree are
+        ' refilled because the restored data may differ.
         cn.ChangeDatabase("master")
         f.ShowDialog()
         cn.ChangeDatabase(strDatabase)
+        FilldtScripts()
         FillTree()
     End Sub
     Public Sub BuildMenu()
