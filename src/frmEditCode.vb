@@ -400,6 +400,7 @@ Public Class frmEditCode
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
+            Exit Sub
 
         End Try
 
