@@ -63,7 +63,8 @@ Public Class DatabaseInstaller
 
         Try
             ' Each press replaces cn with a new connection, which must be open before GetDBNames
-            ' and the later steps use it.
+            ' and the later steps use it; the one it replaces is closed.
+            If Not cn Is Nothing Then cn.Close()
             cn = New OleDbConnection(txtConnectionString.Text)
 
             cn.Open()
@@ -185,6 +186,7 @@ Public Class DatabaseInstaller
                 e.Cancel = True
             End If
         End If
+        If Not e.Cancel AndAlso Not cn Is Nothing Then cn.Close()
     End Sub
 
     Private Sub DatabaseInstaller_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -54,7 +54,8 @@ Public Class InstallDatabase
             Dim reader As StreamReader
             Dim objStream As Stream = objAssembly.GetManifestResourceStream(objAssembly.GetName().Name & "." & Name)
             reader = New StreamReader(objStream)
-            Return reader.ReadToEnd()
+            GetSql = reader.ReadToEnd()
+            reader.Close()
         Catch ex As Exception
             MsgBox("In GetSQL: " & ex.Message)
             Throw ex

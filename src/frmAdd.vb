@@ -109,6 +109,7 @@ Public Class frmAdd
 
                 Dim printers As New SBData
                 Dim dt As DataTable = printers.GetPrinterList(ScriptID)
+                printers.Dispose()
                 cboPrintServer.DataSource = dt
                 cboPrintServer.DisplayMember = "PrintServer"
                 cboPrintServer.SelectedIndex = -1
@@ -125,6 +126,7 @@ Public Class frmAdd
                 picScript.Visible = True
                 Dim script As New SBData
                 Dim dt As DataTable = script.GetCustomFunctionDescriptions(ScriptID)
+                script.Dispose()
                 ' Members are set before DataSource so the list binds with the right columns at
                 ' once.
                 cboCustom.DisplayMember = "Description"
@@ -261,7 +263,11 @@ Public Class frmAdd
         'If not, add new
         If CID = 0 Then
             CID = Crit.AddCriteria(NameText, CritType, flag, ScriptID)
-            If CID = 0 Then MessageBox.Show("Unable to add new Criteria", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If CID = 0 Then
+                MessageBox.Show("Unable to add new Criteria", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Crit.Dispose()
+                Exit Function
+            End If
         End If
 
         'CID Complete
@@ -323,6 +329,9 @@ Public Class frmAdd
 
 
         g.Dispose()
+        pen.Dispose()
+        lgb2.Dispose()
+        lgb.Dispose()
 
     End Sub
 
@@ -361,5 +370,6 @@ Public Class frmAdd
         sel.ShowDialog()
         ' An empty result leaves the server text unchanged.
         If sel.PrintServer <> "" Then cboPrintServer.Text = sel.PrintServer
+        sel.Dispose()
     End Sub
 End Class

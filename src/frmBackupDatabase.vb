@@ -170,6 +170,10 @@ Public Class frmBackupDatabase
         End If
     End Sub
 
+    Private Sub frmBackupDatabase_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+        If Not cn Is Nothing Then cn.Close()
+    End Sub
+
     Private Sub GetDBNames()
         Dim cmd As OleDbCommand
 

@@ -14,7 +14,7 @@ Public Class frmEditCode
     End Sub
 
     ''' <summary>
-    ''' Opened once in FillCustomFunctions and kept open for the life of the form; every query and
+    ''' Opened once in FillCustomFunctions and kept open until the form closes; every query and
     ''' update shares it.
     ''' </summary>
     Private cn As OleDbConnection
@@ -512,8 +512,10 @@ Public Class frmEditCode
     End Sub
 
     Private Sub frmEditCode_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        ' A pending edit gets the same Save prompt on close; closing is never cancelled here.
+        ' A pending edit gets the same Save prompt on close; closing is never cancelled here, so
+        ' the connection is closed too.
         SaveCode()
+        cn.Close()
 
     End Sub
 

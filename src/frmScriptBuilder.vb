@@ -374,6 +374,7 @@ Public Class frmScriptBuilder
         Dim rec As New System.Drawing.Rectangle(0, 66, Width, 10)
         Dim lbrush As New System.Drawing.Drawing2D.LinearGradientBrush(rec, Color.DarkGray, Color.White, 90.0F)
         g.FillRectangle(lbrush, rec)
+        lbrush.Dispose()
         g.Dispose()
         g = pnlScriptSettings.CreateGraphics
         'Bottom Gradient for Settings panel
@@ -382,6 +383,7 @@ Public Class frmScriptBuilder
         ' At 270 degrees the gradient runs upward, so DarkGray sits at the panel's bottom edge.
         lbrush = New System.Drawing.Drawing2D.LinearGradientBrush(rec, Color.DarkGray, Color.White, 270.0F)
         g.FillRectangle(lbrush, rec)
+        lbrush.Dispose()
         g.Dispose()
     End Sub
 
@@ -619,10 +621,11 @@ Public Class frmScriptBuilder
     ''' Application event log, not to the user.
     ''' </summary>
     Private Sub GetGroups()
+        Dim objConnection As OleDbConnection
 
         Try
             Dim strNode As String = "LDAP://" & GetObject("LDAP://rootDSE").Get("defaultNamingContext")
-            Dim objConnection As OleDbConnection = New OleDbConnection("Provider=ADsDSOObject")
+            objConnection = New OleDbConnection("Provider=ADsDSOObject")
             objConnection.Open()
             Dim objCommand As OleDbCommand = New OleDbCommand()
 
@@ -637,6 +640,7 @@ Public Class frmScriptBuilder
             objConnection.Close()
         Catch ex As Exception
             LogEvent("Error querying groups in Active Directory")
+            If Not objConnection Is Nothing Then objConnection.Close()
         End Try
         ' Set outside the Try so that a failed query still releases the wait in LoadAddForm.
         LoadedGroups = True

@@ -55,6 +55,7 @@ Partial Public Class frmScriptSelector
         ' An angle of 270 runs the blend upward: dark gray at the bottom edge, white at the top.
         brush = New LinearGradientBrush(bounds, Color.DarkGray, Color.White, 270.0F)
         g.FillRectangle(brush, bounds)
+        brush.Dispose()
         g.Dispose()
     End Sub
 
