@@ -30,8 +30,6 @@ Public Class DatabaseInstaller
 #End Region
 
 	Private Sub lnkWeb_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkWeb.LinkClicked
-		Dim myProcess As New Process
-
 		Try
 			Process.Start("C:\Program Files\Internet Explorer\IEXPLORE.EXE", "http://www.syrivan.co.uk")
 		Catch ex As Exception
@@ -59,8 +57,6 @@ Public Class DatabaseInstaller
     End Sub
 
     Private Sub bttnNext1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnNext1.Click
-        Dim sqlCom As OleDbCommand
-
         Try
             ' Each press replaces cn with a new connection, which must be open before GetDBNames
             ' and the later steps use it; the one it replaces is closed.

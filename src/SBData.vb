@@ -13,8 +13,6 @@ Friend Class SBData
 #End Region
 
     Public Sub New()
-        Dim Settings As AppSettings
-        Settings = New AppSettings
         ' The connection opens here, so a bad connection string fails at construction, not at the
         ' first query.
         cn = New OleDbConnection(AppSettings.ConnectionString)

@@ -311,26 +311,18 @@ Public Class frmAdd
 
     Private Sub frmAdd_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Dim g As Graphics
-        Dim pen As Pen
         g = Me.CreateGraphics
         Dim lpw As Rectangle = New Rectangle(0, 0, Me.Width, 80)
-        Dim lpw2 As Rectangle = New Rectangle(0, Me.Height - 85, Me.Width, 80)
 
         Dim lgb As Drawing2D.LinearGradientBrush
         ' Gray to white, top to bottom, across the top 80 pixels.
         lgb = New Drawing2D.LinearGradientBrush(lpw, Color.Gray, Color.White, 90.0F)
-        Dim lgb2 As Drawing2D.LinearGradientBrush
-        lgb2 = New Drawing2D.LinearGradientBrush(lpw2, Color.DodgerBlue, Color.White, 270.0F)
-
-        pen = New Pen(lgb, 30)
 
         '------ SOLID FILLING -----
         g.FillRectangle(lgb, lpw)
 
 
         g.Dispose()
-        pen.Dispose()
-        lgb2.Dispose()
         lgb.Dispose()
 
     End Sub

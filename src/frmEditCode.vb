@@ -36,7 +36,6 @@ Public Class frmEditCode
     End Sub
 
     Sub FillCustomFunctions()
-        Dim settings As New AppSettings
         cn = New OleDbConnection(AppSettings.ConnectionString)
         cn.Open()
 

@@ -378,8 +378,7 @@ Public Class frmScriptBuilder
         g.Dispose()
         g = pnlScriptSettings.CreateGraphics
         'Bottom Gradient for Settings panel
-        Dim rec2 As Rectangle = New System.Drawing.Rectangle(0, pnlScriptSettings.Height - 60, pnlScriptSettings.Width, 62)
-        rec = rec2
+        rec = New System.Drawing.Rectangle(0, pnlScriptSettings.Height - 60, pnlScriptSettings.Width, 62)
         ' At 270 degrees the gradient runs upward, so DarkGray sits at the panel's bottom edge.
         lbrush = New System.Drawing.Drawing2D.LinearGradientBrush(rec, Color.DarkGray, Color.White, 270.0F)
         g.FillRectangle(lbrush, rec)
@@ -647,7 +646,6 @@ Public Class frmScriptBuilder
 
     End Sub
     Private Sub LogEvent(ByVal message As String)
-        Dim evntLog As New EventLog("Application")
         System.Diagnostics.EventLog.WriteEntry("ScriptBuilder", message, EventLogEntryType.Error)
     End Sub
 #End Region

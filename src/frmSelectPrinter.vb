@@ -64,7 +64,6 @@ Partial Public Class frmSelectPrinter
             sb1.Text = "Idle."
             Exit Sub
         End If
-        v = New ManagementObject
         q = New ManagementObjectSearcher("Select * from Win32_Printer")
         Try
             q.Scope = New ManagementScope("\\" & currentComputerName & "\root\cimv2")

@@ -36,7 +36,6 @@ Friend Class vbScript
     Public Sub New(ByVal ScriptID As Integer, ByVal ScriptType As enumScriptType)
         Dim ScriptHeader As New System.Text.StringBuilder
         Dim cmd As OleDbCommand
-        Dim Data As String
         Dim rowCriteria, rowPrinter, rowDrives As DataRow
         Dim adp As OleDbDataAdapter
         Dim ds As DataSet
@@ -44,9 +43,7 @@ Friend Class vbScript
         Dim strScriptFooter, strScriptHeader, strCustomScriptHeader, StrCustomScriptFooter As String
 
         'Connect to DB
-        Dim s As New AppSettings
-        Data = AppSettings.ConnectionString
-        cn = New OleDbConnection(Data)
+        cn = New OleDbConnection(AppSettings.ConnectionString)
         ' The connection stays open while the constructor runs, because the GetGlobal helpers run
         ' their queries on cn; it is closed once the text is built.
         cn.Open()
@@ -409,7 +406,6 @@ Friend Class vbScript
     ''' cannot be started.
     ''' </summary>
     Public Sub RunScript()
-        Dim objProcess As System.Diagnostics.Process
         Dim startInfo As System.Diagnostics.ProcessStartInfo
         Dim tmpFile As String = gettmpScriptName()
         Call WriteScript(tmpFile)
@@ -419,7 +415,6 @@ Friend Class vbScript
         'Run script using registered ActiveScript
         startInfo.FileName = tmpFile
         startInfo.ErrorDialog = True
-        objProcess = New System.Diagnostics.Process
         System.Diagnostics.Process.Start(startInfo)
     End Sub
 
