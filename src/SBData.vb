@@ -108,7 +108,7 @@ Friend Class SBData
         CID = CInt(cmd.ExecuteScalar())
         sql = "DELETE CustomScript WHERE PrimaryKey = ?"
         cmd.CommandText = sql
-        result = CInt(cmd.ExecuteNonQuery())
+        result = cmd.ExecuteNonQuery()
         DeleteCriteriaIfChildless(CID)
         ' Any result other than one deleted row falls through to the Boolean default, False.
         If result = 1 Then
@@ -261,7 +261,7 @@ Friend Class SBData
         cmd = New OleDbCommand("DELETE FROM Printers WHERE PrimaryKey = ?", cn)
         cmd.Parameters.Add("@P1", PrimaryKey)
         Try
-            Result = CInt(cmd.ExecuteNonQuery())
+            Result = cmd.ExecuteNonQuery()
         Catch ex As Exception
             MessageBox.Show(ex.ToString())
             Result = 0

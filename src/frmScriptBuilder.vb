@@ -827,10 +827,9 @@ Public Class frmScriptBuilder
     End Function
     ''' <summary>
     ''' True when Parent is any ancestor of Child, not only its direct parent. A Nothing child gives
-    ''' False. The result is a boxed Boolean, so callers compare it with False or use it directly in
-    ''' If.
+    ''' False.
     ''' </summary>
-    Public Function IsChild(ByVal Parent As Crownwood.DotNetMagic.Controls.Node, ByVal Child As Crownwood.DotNetMagic.Controls.Node) As Object
+    Public Function IsChild(ByVal Parent As Crownwood.DotNetMagic.Controls.Node, ByVal Child As Crownwood.DotNetMagic.Controls.Node) As Boolean
         Dim bLoop As Boolean = True
         If Child Is Nothing Then Return False
         While bLoop
@@ -958,14 +957,14 @@ Public Class frmScriptBuilder
             Dim Drivenode As New Crownwood.DotNetMagic.Controls.Node
             Dim DriveUNC As New Crownwood.DotNetMagic.Controls.Node
             Drivenode.Expand()
-            Drivenode.Text = CType(dr("Drive") & ":\", String)
+            Drivenode.Text = dr("Drive") & ":\"
             Drivenode.Key = dr("PrimaryKey")
             Drivenode.ImageIndex = i_mappeddriveidx
             DriveUNC.ImageIndex = i_networkfolderidx
             DriveUNC.Text = CType(dr("NetworkPath"), String)
             ' The path child needs a key distinct from the drive's, so "P" is appended to the
             ' drive's Guid text.
-            DriveUNC.Key = CType(dr("PrimaryKey").ToString + "P", String)
+            DriveUNC.Key = dr("PrimaryKey").ToString + "P"
             Drivenode.Nodes.Add(DriveUNC)
             'Fetch or Create Drive Node
             Dim Drives As Crownwood.DotNetMagic.Controls.Node = tc1.GetNodeFromKey(dr("CID") & "M")
@@ -1149,7 +1148,7 @@ Public Class frmScriptBuilder
     'Used to handle working with database nul values.
     Private Sub FormatCheckBox(ByVal sender As Object, ByVal e As ConvertEventArgs)
         If e.Value Is System.DBNull.Value Then
-            e.Value = CType(False, Object)
+            e.Value = False
         End If
     End Sub
     ''' <summary>

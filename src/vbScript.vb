@@ -461,10 +461,9 @@ Friend Class vbScript
     End Function
 
     ''' <summary>
-    ''' Returns Nothing when the footer is empty. The function is declared without a type, so it
-    ''' returns Object, and the caller's Append accepts it either way.
+    ''' Returns Nothing when the footer is empty.
     ''' </summary>
-    Private Function getGlobalFooter()
+    Private Function getGlobalFooter() As String
         Dim strSql, strTitleFooter, strFooter As String
         Dim cmd As OleDbCommand
         strSql = "SELECT GlobalFooter FROM Global WHERE ID = 1"
@@ -480,7 +479,7 @@ Friend Class vbScript
         End If
     End Function
 
-    Private Function getGlobalCustomFooter()
+    Private Function getGlobalCustomFooter() As String
         Dim strSql, strTitleFooter, strFooter As String
         Dim cmd As OleDbCommand
         strSql = "SELECT GlobalCustomFooter FROM Global WHERE ID = 1"
