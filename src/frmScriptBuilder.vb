@@ -19,8 +19,8 @@ Public Class frmScriptBuilder
     Private Const i_driveidx As Integer = 5
     Private Const i_networkfolderidx As Integer = 6
     ''' <summary>
-    ''' Images are also set by literal numbers elsewhere: 1 and 2 for printers, and 3 and 11 in
-    ''' FillTree. Changing these constants or the image list order affects both.
+    ''' An image is also set by a literal number elsewhere: 11 for a custom function in FillTree.
+    ''' Changing these constants or the image list order affects both.
     ''' </summary>
     Private Const i_Scriptidx As Integer = 10
     Private Const i_Groupidx As Integer = 8
@@ -492,9 +492,8 @@ Public Class frmScriptBuilder
                     If PrinterNode = "Printers" Then
                         pm.MenuCommands.Add(Printer)
                         pm.MenuCommands.Add(mnuDeletePrinter)
-                        ' ImageIndex 2 is i_Defaultprinteridx, which FillTree gives to default
-                        ' printers.
-                        If CurrentNode.ImageIndex = 2 Then
+                        ' FillTree gives default printers i_Defaultprinteridx.
+                        If CurrentNode.ImageIndex = i_Defaultprinteridx Then
                             pm.MenuCommands.Add(DeleteDefault)
                         Else
                             pm.MenuCommands.Add(SetDefault)
@@ -792,14 +791,14 @@ Public Class frmScriptBuilder
             CID = CType(CurrentNode.Parent.Parent.Key, Integer)
             Dim data As New SBData
 
-            ' The icon doubles as the default flag: 2 is default and 1 is not. SetDefault is keyed
-            ' by CID and printer name rather than by the printer's Guid.
-            If CurrentNode.ImageIndex = 2 Then 'Set to Not default 
+            ' The icon doubles as the default flag. SetDefault is keyed by CID and printer name
+            ' rather than by the printer's Guid.
+            If CurrentNode.ImageIndex = i_Defaultprinteridx Then 'Set to Not default 
                 data.SetDefault(CID, PrinterName, False)
-                CurrentNode.ImageIndex = 1
+                CurrentNode.ImageIndex = i_Printeridx
             Else 'Set to Default
                 data.SetDefault(CID, PrinterName, True)
-                CurrentNode.ImageIndex = 2
+                CurrentNode.ImageIndex = i_Defaultprinteridx
             End If
         Else
             MessageBox.Show("This is a local printer and must remain default.  Please delete this printer if you do not want it to be default", "WARNING", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -939,8 +938,7 @@ Public Class frmScriptBuilder
                 Computer = New Crownwood.DotNetMagic.Controls.Node
                 Computer.Text = "Printers"
                 Computer.Key = dr("CID") & "P"
-                ' The printer folder uses image 3, the value of i_networkprinteridx.
-                Computer.ImageIndex = 3
+                Computer.ImageIndex = i_networkprinteridx
                 Parent.Nodes.Add(Computer)
             End If
             Computer.Nodes.Add(Printer)

@@ -162,16 +162,16 @@ Friend Class vbScript
             Select Case rowCriteria.Item("Type")
                 Case 1 'Computer Name
                     Select Case rowCriteria.Item("Flag")
-                        Case 3  'Equals
+                        Case intEquals
                             SubHeader.AppendFormat("IF ComputerName = {2}{0}{2} THEN{1}", rowCriteria.Item("Data"), vbCrLf, Chr(34))
 
-                        Case 0  'BeginsWith
+                        Case intBeginsWith
                             SubHeader.AppendFormat("IF BeginsWith(ComputerName,{2}{0}{2}) THEN{1}", rowCriteria.Item("Data"), vbCrLf, Chr(34))
 
-                        Case 1  'EndsWith
+                        Case intEndsWith
                             SubHeader.AppendFormat("IF EndsWith(ComputerName,{2}{0}{2}) THEN{1}", rowCriteria.Item("Data"), vbCrLf, Chr(34))
 
-                        Case 2  'Contains
+                        Case intContains
                             ' InStr returns 0 when the text is not found and its position
                             ' otherwise, and VBScript treats any nonzero value as true.
                             SubHeader.AppendFormat("IF InStr(1, ComputerName, {2}{0}{2}) THEN{1}", rowCriteria.Item("Data"), vbCrLf, Chr(34))
