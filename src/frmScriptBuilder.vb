@@ -156,7 +156,7 @@ Public Class frmScriptBuilder
         Dim File As New Crownwood.DotNetMagic.Menus.MenuCommand("File")
         Dim Help1 As New Crownwood.DotNetMagic.Menus.MenuCommand("Help")
         Dim View As New Crownwood.DotNetMagic.Menus.MenuCommand("View")
-        Dim nodDatabase As New Crownwood.DotNetMagic.Menus.MenuCommand("Database")
+        Dim mnuDatabase As New Crownwood.DotNetMagic.Menus.MenuCommand("Database")
 
         'SubMenu Items
         Dim mnuExpand As New Crownwood.DotNetMagic.Menus.MenuCommand("Expand Nodes")
@@ -164,13 +164,13 @@ Public Class frmScriptBuilder
         Dim mnuContent As New Crownwood.DotNetMagic.Menus.MenuCommand("Content")
 
 
-        Dim bttnBackup As New Crownwood.DotNetMagic.Menus.MenuCommand("Backup Database")
-        nodDatabase.MenuCommands.Add(bttnBackup)
-        AddHandler bttnBackup.Click, AddressOf mnuBackup_Click
+        Dim mnuBackup As New Crownwood.DotNetMagic.Menus.MenuCommand("Backup Database")
+        mnuDatabase.MenuCommands.Add(mnuBackup)
+        AddHandler mnuBackup.Click, AddressOf mnuBackup_Click
 
-        Dim bttnRestore As New Crownwood.DotNetMagic.Menus.MenuCommand("Restore Database")
-        nodDatabase.MenuCommands.Add(bttnRestore)
-        AddHandler bttnRestore.Click, AddressOf mnuRestore_Click
+        Dim mnuRestore As New Crownwood.DotNetMagic.Menus.MenuCommand("Restore Database")
+        mnuDatabase.MenuCommands.Add(mnuRestore)
+        AddHandler mnuRestore.Click, AddressOf mnuRestore_Click
 
         mnuContent.ImageList = imgMenu
         mnuContent.ImageIndex = 10
@@ -189,7 +189,7 @@ Public Class frmScriptBuilder
         AddHandler mnuExpand.Click, AddressOf mnuExpand_click
         AddHandler mnuCollapse.Click, AddressOf mnuCollapse_click
         'new menu items
-        Menu1.MenuCommands.AddRange(New Crownwood.DotNetMagic.Menus.MenuCommand() {File, View, Help1, nodDatabase})
+        Menu1.MenuCommands.AddRange(New Crownwood.DotNetMagic.Menus.MenuCommand() {File, View, Help1, mnuDatabase})
         Dim mnuExit As New Crownwood.DotNetMagic.Menus.MenuCommand("Exit")
         Dim mnuSeperate As New Crownwood.DotNetMagic.Menus.MenuCommand("-")
         Dim mnuAbout As New Crownwood.DotNetMagic.Menus.MenuCommand("About")
@@ -224,7 +224,7 @@ Public Class frmScriptBuilder
         mnuAbout.ImageIndex = 9
         File.MenuCommands.AddRange(New Crownwood.DotNetMagic.Menus.MenuCommand() {mnuScript, mnuCode, mnuBuild, mnuRun, mnuPreview, mnuSeperate, mnuExit})
         Help1.MenuCommands.AddRange(New Crownwood.DotNetMagic.Menus.MenuCommand() {mnuAbout, mnuContent})
-        AddHandler mnuAbout.Click, AddressOf mnuAbount_Click
+        AddHandler mnuAbout.Click, AddressOf mnuAbout_Click
         AddHandler mnuExit.Click, AddressOf bttnExit_Click
         AddHandler mnuPreview.Click, AddressOf bttnPreview_Click
         AddHandler mnuRun.Click, AddressOf bttnRunScript_Click
@@ -238,13 +238,13 @@ Public Class frmScriptBuilder
     ''' the gradient is redrawn at once.
     ''' </summary>
     Private Sub mnuShowHideSettings_Click(ByVal sender As Object, ByVal e As EventArgs)
-        Dim mnuTest As Crownwood.DotNetMagic.Menus.MenuCommand = CType(sender, Crownwood.DotNetMagic.Menus.MenuCommand)
-        If mnuTest.Checked = True Then
-            mnuTest.Checked = False
+        Dim mnuShowHideSettings As Crownwood.DotNetMagic.Menus.MenuCommand = CType(sender, Crownwood.DotNetMagic.Menus.MenuCommand)
+        If mnuShowHideSettings.Checked = True Then
+            mnuShowHideSettings.Checked = False
             pnlScriptSettings.Visible = False
             tc1.Dock = DockStyle.Fill
         Else
-            mnuTest.Checked = True
+            mnuShowHideSettings.Checked = True
             pnlScriptSettings.Visible = True
             tc1.Dock = DockStyle.Left
             tc1.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
@@ -252,7 +252,7 @@ Public Class frmScriptBuilder
 
         End If
     End Sub
-    Private Sub mnuAbount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim f As New frmAbout()
         f.ShowDialog()
     End Sub
@@ -459,16 +459,16 @@ Public Class frmScriptBuilder
                 Return
             End If
             Dim PrinterNode As String
-            Dim CID As Integer
-            ' CID here is a level, not a criteria key (see TreeCount). Level 2 is a criteria node,
-            ' 3 a folder, 4 a printer, drive or function, and 5 a drive's path.
-            CID = TreeCount(CurrentNode)
+            Dim iLevel As Integer
+            ' See TreeCount. Level 2 is a criteria node, 3 a folder, 4 a printer, drive or
+            ' function, and 5 a drive's path.
+            iLevel = TreeCount(CurrentNode)
 
             If IsChild(NodComputers, CurrentNode) Then
             Else
-                CID += 1
+                iLevel += 1
             End If
-            Select Case CID
+            Select Case iLevel
                 Case 2
                     pm.MenuCommands.AddRange(New Crownwood.DotNetMagic.Menus.MenuCommand() {Printer, Drive, UDF})
                     If IsChild(NodComputers, CurrentNode) Then pm.MenuCommands.Add(mnuDeleteCID)
@@ -930,18 +930,18 @@ Public Class frmScriptBuilder
 
             End If
             'Get or Create the Printer Node
-            Dim Computer As Crownwood.DotNetMagic.Controls.Node = tc1.GetNodeFromKey(dr("CID") & "P")
-            If Computer Is Nothing Then
+            Dim Printers As Crownwood.DotNetMagic.Controls.Node = tc1.GetNodeFromKey(dr("CID") & "P")
+            If Printers Is Nothing Then
                 ' The criteria node keyed by the CID must already exist from step 1. That is why
                 ' criteria are loaded before printers, drives and functions.
                 Dim Parent As Crownwood.DotNetMagic.Controls.Node = tc1.GetNodeFromKey(dr("CID"))
-                Computer = New Crownwood.DotNetMagic.Controls.Node
-                Computer.Text = "Printers"
-                Computer.Key = dr("CID") & "P"
-                Computer.ImageIndex = i_networkprinteridx
-                Parent.Nodes.Add(Computer)
+                Printers = New Crownwood.DotNetMagic.Controls.Node
+                Printers.Text = "Printers"
+                Printers.Key = dr("CID") & "P"
+                Printers.ImageIndex = i_networkprinteridx
+                Parent.Nodes.Add(Printers)
             End If
-            Computer.Nodes.Add(Printer)
+            Printers.Nodes.Add(Printer)
         End While
         dr.Close()
         dr = Nothing
