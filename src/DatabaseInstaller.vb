@@ -25,7 +25,7 @@ Public Class DatabaseInstaller
     ''' Must be set before the form loads, since Load copies it into the schema text box.
     ''' </summary>
     Public SchemaSQL As String
-    Public ProducName As String
+    Public Shadows ProductName As String
     Public EditSchema As Boolean = False
 #End Region
 
@@ -186,7 +186,7 @@ Public Class DatabaseInstaller
     End Sub
 
     Private Sub DatabaseInstaller_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        lblInfo.Text = lblInfo.Text.Replace("<ProductName>", ProducName)
+        lblInfo.Text = lblInfo.Text.Replace("<ProductName>", [ProductName])
         txtSchema.Text = SchemaSQL
     End Sub
 

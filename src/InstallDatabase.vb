@@ -78,7 +78,7 @@ Public Class InstallDatabase
         Dim dbInstaller As New DatabaseInstaller
         dbInstaller.SchemaSQL = strSchema
         dbInstaller.EditSchema = True
-        dbInstaller.ProducName = "Script Builder"
+        dbInstaller.ProductName = "Script Builder"
         dbInstaller.ShowDialog()
     End Sub
 

@@ -90,7 +90,7 @@ Public Class frmAdd
 
     End Sub
 
-    Private Sub frmAddPrinter_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAdd_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Not dtGroups Is Nothing Then
             ' Bind groups before Mode2 sets cboGroup.Text, since binding selects the first row and
             ' would replace the prefilled name.
@@ -312,14 +312,14 @@ Public Class frmAdd
     Private Sub frmAdd_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Dim g As Graphics
         g = Me.CreateGraphics
-        Dim lpw As Rectangle = New Rectangle(0, 0, Me.Width, 80)
+        Dim rec As Rectangle = New Rectangle(0, 0, Me.Width, 80)
 
         Dim lgb As Drawing2D.LinearGradientBrush
         ' Gray to white, top to bottom, across the top 80 pixels.
-        lgb = New Drawing2D.LinearGradientBrush(lpw, Color.Gray, Color.White, 90.0F)
+        lgb = New Drawing2D.LinearGradientBrush(rec, Color.Gray, Color.White, 90.0F)
 
         '------ SOLID FILLING -----
-        g.FillRectangle(lgb, lpw)
+        g.FillRectangle(lgb, rec)
 
 
         g.Dispose()

@@ -417,12 +417,12 @@ Public Class frmEditCode
     End Sub
 
     Private Sub DeleteScript()
-        Dim nodParent As Crownwood.DotNetMagic.Controls.Node = Me.tc1.SelectedNode
+        Dim nodCustom As Crownwood.DotNetMagic.Controls.Node = Me.tc1.SelectedNode
         ' Only children of the two CustomFunctions groups can be deleted.
-        If nodParent.Parent Is nodLocalCustomFunctions Or nodParent.Parent Is nodGlobalCustomFunctions Then
+        If nodCustom.Parent Is nodLocalCustomFunctions Or nodCustom.Parent Is nodGlobalCustomFunctions Then
 
             If MessageBox.Show("Are you sure you want to delete the '" & _
-            nodParent.Text & "' Custom function?", "Confirm Delete", MessageBoxButtons.YesNo, _
+            nodCustom.Text & "' Custom function?", "Confirm Delete", MessageBoxButtons.YesNo, _
             MessageBoxIcon.Question) = DialogResult.Yes Then
 
                 'Delete Custom Function
@@ -434,7 +434,7 @@ Public Class frmEditCode
                 ' Counts CustomScript rows that refer to this function; the user may still go
                 ' ahead.
                 cmd = New OleDbCommand(sql, cn)
-                cmd.Parameters.Add("@P1", nodParent.Key)
+                cmd.Parameters.Add("@P1", nodCustom.Key)
                 Dim count As Integer = CType(cmd.ExecuteScalar, Integer)
                 If count > 0 Then
                     'In Use Message
@@ -446,8 +446,8 @@ Public Class frmEditCode
 
                 Dim DB As New SBData
                 ' The tree node is removed only when the database delete reports success.
-                If DB.DeleteScript(CType(nodParent.Key, Guid), True) Then
-                    nodParent.Remove()
+                If DB.DeleteScript(CType(nodCustom.Key, Guid), True) Then
+                    nodCustom.Remove()
                 End If
 
                 'Cannot undo, since we do not know who used it!

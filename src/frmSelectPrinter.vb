@@ -57,7 +57,7 @@ Partial Public Class frmSelectPrinter
         Dim v As ManagementObject
         Dim q As ManagementObjectSearcher
         Dim Val As String
-        'listestimmt die Druckernamen auf
+        'Lists the shared printers
         sb1.Text = "Adding Printers..."
         tcPrinters.Nodes.Clear()
         If currentComputerName = "" Then
