@@ -458,7 +458,7 @@ Public Class frmScriptBuilder
                 pm.TrackPopup(tc1.PointToScreen(New Point(e.X, e.Y)))
                 Return
             End If
-            Dim PrinterNode As String
+            Dim FolderText As String
             Dim iLevel As Integer
             ' See TreeCount. Level 2 is a criteria node, 3 a folder, 4 a printer, drive or
             ' function, and 5 a drive's path.
@@ -477,19 +477,19 @@ Public Class frmScriptBuilder
                 Case 3 'Custom Functions, Drives, Printers
                     ' Folder nodes are told apart only by these texts. FillTree writes the same
                     ' texts, and CanEdit and tc1_AfterLabelEdit test them.
-                    PrinterNode = CurrentNode.Text
-                    If PrinterNode = "Printers" Then
+                    FolderText = CurrentNode.Text
+                    If FolderText = "Printers" Then
                         pm.MenuCommands.Add(Printer)
-                    ElseIf PrinterNode = "Mapped Drives" Then
+                    ElseIf FolderText = "Mapped Drives" Then
                         pm.MenuCommands.Add(Drive)
-                    ElseIf PrinterNode = "Custom Functions" Then
+                    ElseIf FolderText = "Custom Functions" Then
                         pm.MenuCommands.Add(UDF)
                     End If
                 Case 4
 
                     'Get text to see if we are working with a drive or a printer or a UDF
-                    PrinterNode = CurrentNode.Parent.Text
-                    If PrinterNode = "Printers" Then
+                    FolderText = CurrentNode.Parent.Text
+                    If FolderText = "Printers" Then
                         pm.MenuCommands.Add(Printer)
                         pm.MenuCommands.Add(mnuDeletePrinter)
                         ' FillTree gives default printers i_Defaultprinteridx.
@@ -499,11 +499,11 @@ Public Class frmScriptBuilder
                             pm.MenuCommands.Add(SetDefault)
                         End If
                     Else
-                        If PrinterNode = "Mapped Drives" Then
+                        If FolderText = "Mapped Drives" Then
                             pm.MenuCommands.Add(Drive)
                             pm.MenuCommands.Add(mnuDeleteDrive)
                         Else
-                            If PrinterNode = "Custom Functions" Then
+                            If FolderText = "Custom Functions" Then
                                 pm.MenuCommands.Add(UDF)
                                 pm.MenuCommands.Add(DeleteUDF)
                             End If

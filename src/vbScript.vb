@@ -34,7 +34,7 @@ Friend Class vbScript
 
     'Returns the script consisting of header, creteria conditions and footer
     Public Sub New(ByVal ScriptID As Integer, ByVal ScriptType As enumScriptType)
-        Dim ScriptHeader As New System.Text.StringBuilder
+        Dim strScript As New System.Text.StringBuilder
         Dim cmd As OleDbCommand
         Dim rowCriteria, rowPrinter, rowDrives As DataRow
         Dim adp As OleDbDataAdapter
@@ -74,7 +74,7 @@ Friend Class vbScript
             ' This must come first. OPTION EXPLICIT has to precede every other VBScript statement,
             ' and the objNetwork, objFSO, ComputerName and UserName declared here are used by
             ' every generated criterion.
-            ScriptHeader.Append(GetHeader(rdr.Item("OptionExplicit"), rdr.Item("OnErrorResumeNext")))
+            strScript.Append(GetHeader(rdr.Item("OptionExplicit"), rdr.Item("OnErrorResumeNext")))
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString())
@@ -91,8 +91,8 @@ Friend Class vbScript
 
         'Get User specified script header
         If strScriptHeader <> "" Then
-            ScriptHeader.Append("'~~~~~~~~~~~~~~ User Script Header ~~~~~~~~~~~~~~~~~~~~~~~" & vbCrLf)
-            ScriptHeader.Append(strScriptHeader & vbCrLf)
+            strScript.Append("'~~~~~~~~~~~~~~ User Script Header ~~~~~~~~~~~~~~~~~~~~~~~" & vbCrLf)
+            strScript.Append(strScriptHeader & vbCrLf)
         End If
 
 
@@ -101,24 +101,24 @@ Friend Class vbScript
         If ScriptType = enumScriptType.CustomScript Or ScriptType = enumScriptType.CombinedScript Then
             'Global Custom Script Header
             If strCustomScriptHeader <> "" Then
-                ScriptHeader.Append("'~~~~~~~~~~~~~~ Custom Script Header ~~~~~~~~~~~~~~~~~~~~~" & vbCrLf)
-                ScriptHeader.Append(strCustomScriptHeader & vbCrLf)
+                strScript.Append("'~~~~~~~~~~~~~~ Custom Script Header ~~~~~~~~~~~~~~~~~~~~~" & vbCrLf)
+                strScript.Append(strCustomScriptHeader & vbCrLf)
             End If
 
             'Get Global Header and Custom Header
-            ScriptHeader.Append(GetGlobalHeader())
+            strScript.Append(GetGlobalHeader())
             ' The global helpers return Nothing when their text is empty, and appending Nothing
             ' adds nothing.
-            ScriptHeader.Append(GetGlobalCustomHeader())
+            strScript.Append(GetGlobalCustomHeader())
 
         Else
             'Get Global Header
-            ScriptHeader.Append(GetGlobalHeader())
+            strScript.Append(GetGlobalHeader())
 
         End If
 
         'Get Script Body
-        ScriptHeader.Append("'~~~~~~~~~~~~~~ Script Body ~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~" & vbCrLf & vbCrLf)
+        strScript.Append("'~~~~~~~~~~~~~~ Script Body ~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~" & vbCrLf & vbCrLf)
 
         'Load the criteria and their actions
         cmd = New OleDbCommand("SELECT * FROM Criteria WHERE ScriptID = ? ORDER BY Type, Flag, Data", cn)
@@ -250,51 +250,51 @@ Friend Class vbScript
             ' Criteria with no actions for this script type are left out entirely, including their
             ' IF and END IF.
             If intLineCount > 0 Then
-                ScriptHeader.Append(SubHeader.ToString())
+                strScript.Append(SubHeader.ToString())
             End If
 
         Next
 
-        ScriptHeader.Append(vbCrLf + vbCrLf)
+        strScript.Append(vbCrLf + vbCrLf)
 
         'Get the user specified footer
         If strScriptFooter <> "" Then
-            ScriptHeader.Append("'~~~~~~~~~~~~~~ User Script Footer ~~~~~~~~~~~~~~~~~~~~~~~" & vbCrLf)
-            ScriptHeader.Append(strScriptFooter & vbCrLf)
+            strScript.Append("'~~~~~~~~~~~~~~ User Script Footer ~~~~~~~~~~~~~~~~~~~~~~~" & vbCrLf)
+            strScript.Append(strScriptFooter & vbCrLf)
         End If
 
 
         If ScriptType = enumScriptType.CustomScript Or ScriptType = enumScriptType.CombinedScript Then
 
             If StrCustomScriptFooter <> "" Then
-                ScriptHeader.Append("'~~~~~~~~~~~~~~ Custom Script Footer ~~~~~~~~~~~~~~~~~~~~~" & vbCrLf)
-                ScriptHeader.Append(StrCustomScriptFooter & vbCrLf)
+                strScript.Append("'~~~~~~~~~~~~~~ Custom Script Footer ~~~~~~~~~~~~~~~~~~~~~" & vbCrLf)
+                strScript.Append(StrCustomScriptFooter & vbCrLf)
             End If
 
             'Get Global Footer and Custom Footer
-            ScriptHeader.Append(getGlobalFooter())
-            ScriptHeader.Append(getGlobalCustomFooter() & vbCrLf)
+            strScript.Append(getGlobalFooter())
+            strScript.Append(getGlobalCustomFooter() & vbCrLf)
 
         Else
             'Get Global Footer
-            ScriptHeader.Append(getGlobalFooter())
+            strScript.Append(getGlobalFooter())
 
         End If
 
 
         ' VBScript makes Function definitions available anywhere in the script, so appending them
         ' after the body still lets the calls above reach them.
-        ScriptHeader.Append("'~~~~~~~~~~~~~~ Built-in Functions ~~~~~~~~~~~~~~~~~~~~~~~" & vbCrLf & vbCrLf)
+        strScript.Append("'~~~~~~~~~~~~~~ Built-in Functions ~~~~~~~~~~~~~~~~~~~~~~~" & vbCrLf & vbCrLf)
 
         'Write Built-in Functions
-        ScriptHeader.Append(GetFunctions() & vbCrLf)
+        strScript.Append(GetFunctions() & vbCrLf)
 
         'Write Ending Comments
-        ScriptHeader.Append("'~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~" & vbCrLf)
-        ScriptHeader.Append("'~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~" & vbCrLf & vbCrLf)
+        strScript.Append("'~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~" & vbCrLf)
+        strScript.Append("'~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~" & vbCrLf & vbCrLf)
 
 
-        ScriptText = ScriptHeader.ToString()
+        ScriptText = strScript.ToString()
         cn.Close()
 
     End Sub
