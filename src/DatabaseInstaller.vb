@@ -186,7 +186,7 @@ Public Class DatabaseInstaller
     End Sub
 
     Private Sub DatabaseInstaller_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        lblInfo.Text = lblInfo.Text.Replace("<ProductName>", [ProductName])
+        lblInfo.Text = lblInfo.Text.Replace("<ProductName>", ProductName)
         txtSchema.Text = SchemaSQL
     End Sub
 
