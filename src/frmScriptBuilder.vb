@@ -1194,6 +1194,8 @@ Public Class frmScriptBuilder
     End Sub
     Private Sub bttnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnCancel.Click
         cmScript.CancelCurrentEdit()
+        ' Cancelling an added row raises no PositionChanged, so the label and tree are refreshed here.
+        UpdatePos(Me, EventArgs.Empty)
         ToggleEditMode(False)
     End Sub
     Private Sub bttnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnDelete.Click
@@ -1270,6 +1272,9 @@ Public Class frmScriptBuilder
         If dtScripts.Rows.Count = 0 Then
             bttnAdd_Click()
         Else
+            ' Mono's bindings write into the row without beginning an edit on it, so Cancel would
+            ' have nothing to take back. The edit is begun here, as .NET's bindings begin it.
+            CType(cmScript.Current, DataRowView).BeginEdit()
             ToggleEditMode(True)
         End If
 

@@ -102,4 +102,32 @@ Public Class DatabaseTests
         AppSettings.ConnectionString = restoreConnection
         Assert.Equal("Kept", Scalar("SELECT ScriptName FROM Scripts"))
     End Sub
+
+    <Fact>
+    Public Sub CancelTakesBackTheEditAndTheAddedScript()
+        InstallDatabase()
+        AddScript("Logon")
+        AddScript("Second")
+        AddScript("Third")
+        Dim f As New frmScriptBuilder
+        f.Show()
+        Click(f, "bttnNext_Click")
+        Click(f, "bttnEdit_Click")
+        f.txtDescription.Focus()
+        f.txtDescription.Text = "Changed"
+        ' Leaving the text box writes it into the row, as a click on Cancel does.
+        f.txtName.Focus()
+        Click(f, "bttnCancel_Click")
+        Assert.Equal("", f.txtDescription.Text)
+        Click(f, "bttnNext_Click")
+        Click(f, "bttnEdit_Click")
+        f.txtDescription.Text = "Third script"
+        Assert.True(CBool(Invoke(f, "UpdateDB")))
+        Assert.Equal(DBNull.Value, Scalar("SELECT Description FROM Scripts WHERE ScriptName = ?", "Second"))
+
+        Click(f, "bttnAdd_Click")
+        Click(f, "bttnCancel_Click")
+        Assert.Equal("3 / 3", f.lblPos.Text)
+        f.Dispose()
+    End Sub
 End Class
