@@ -1194,7 +1194,8 @@ Public Class frmScriptBuilder
     End Sub
     Private Sub bttnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnCancel.Click
         cmScript.CancelCurrentEdit()
-        ' Cancelling an added row raises no PositionChanged, so the label and tree are refreshed here.
+        ' Cancelling an added row raises no PositionChanged, so the label and tree are refreshed
+        ' here.
         UpdatePos(Me, EventArgs.Empty)
         ToggleEditMode(False)
     End Sub
